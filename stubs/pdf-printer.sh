@@ -9,7 +9,7 @@ if ! dpkg -s cups printer-driver-cups-pdf >/dev/null 2>&1; then
     DEBIAN_FRONTEND=noninteractive $SUDO apt-get install -y --no-install-recommends cups printer-driver-cups-pdf
 fi
 pgrep -x cupsd >/dev/null || $SUDO /usr/sbin/cupsd
-until lpstat -r >/dev/null 2>&1; do sleep 1; done
+until lpstat -r | grep -qx "scheduler is running"; do sleep 1; done
 $SUDO lpadmin -p PDF -E -v cups-pdf:/ -m "$(lpinfo -m | grep -i cups-pdf | head -1 | cut -d' ' -f1)"
 $SUDO cupsenable PDF
 $SUDO cupsaccept PDF
