@@ -42,6 +42,7 @@ Public Class FormTests
                 closer.Stop()
                 Using gif As New Bitmap(form.SaveFileDialog1.FileName)
                     Assert.Equal(New Size(170, 148), gif.Size)
+                    Assert.Equal(Imaging.ImageFormat.Gif, gif.RawFormat)
                     Assert.Equal(Color.Black.ToArgb(), gif.GetPixel(140, 98).ToArgb())
                     Assert.NotEqual(Color.Black.ToArgb(), gif.GetPixel(60, 60).ToArgb())
                 End Using
