@@ -70,13 +70,12 @@ Public Class Form1
     Private Sub SaveFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SaveFileDialog1.FileOk
         Dim fam As New ClassLibraryDrawFam.VBDraw.DrawClass001()
 
-        Dim bitmap As New Bitmap(xw, yw)
-        Dim g As Graphics = Graphics.FromImage(bitmap)
-        ' Fills the new bitmap with white before drawing.
-        g.Clear(Color.White)
-        wmax = fam.DrawFamtree(g, ip, sss, wmax)
-        bitmap.Save(SaveFileDialog1.FileName, ImageFormat.Gif)
-        g.Dispose()
+        Using bitmap As New Bitmap(xw, yw), g As Graphics = Graphics.FromImage(bitmap)
+            ' Fills the new bitmap with white before drawing.
+            g.Clear(Color.White)
+            wmax = fam.DrawFamtree(g, ip, sss, wmax)
+            bitmap.Save(SaveFileDialog1.FileName, ImageFormat.Gif)
+        End Using
         MsgBox(SaveFileDialog1.FileName + "に保存しました。")
     End Sub
 
