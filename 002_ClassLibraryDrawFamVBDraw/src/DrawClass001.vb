@@ -68,7 +68,9 @@ Public Class DrawClass001
             hi = 50.0F - CSng(sss(i, 2)) * s     ' 四角 Y
 
             If CDbl(sss(i, 0)) = 1.0 Then                ' 文字
-                g.DrawString(sss(i, 3), New Font(FontFamily.GenericSansSerif, fm), Brushes.Black, swi - 2.0F * s, hi - 10.0F * s)
+                Using font_1 As New Font(FontFamily.GenericSansSerif, fm)
+                    g.DrawString(sss(i, 3), font_1, Brushes.Black, swi - 2.0F * s, hi - 10.0F * s)
+                End Using
 
             ElseIf CDbl(sss(i, 0)) = 2.0 Then          ' 四角
                 ' The square's right edge is at X and it is centred vertically on Y.
@@ -118,6 +120,8 @@ Public Class DrawClass001
             i = i + 1
         Loop
 
+        pen_1.Dispose()
+        brush_1.Dispose()
         Return smax
         '************ 描画 ************
     End Function
