@@ -23,87 +23,90 @@ Public Class Rfamtree
         yy(0) = 0
         yy(1) = 0
         FileOpen(1, "famtree.tex", OpenMode.Input)
-        Do While Not EOF(1)
-            ss = LineInput(1)
-            If Mid(ss, 2, 3) = "put" Then
-                ' Cuts off the leading "\put(" and the final character. For example,
-                ' "\put(10,-20){\circle{3}}" splits into "10", "-20)", "\circle", "3" and "". A
-                ' text label containing a comma, brace or parenthesis is cut short.
-                j = CInt(StrSplitS(Mid(ss, 6, Len(ss) - 6), ",", "{", "(", "}", xx))
-                sss(n, 1) = CObj(xx(0))
-                idx = CDbl(xx(0))
-                If yy(0) < idx Then
-                    yy(0) = CSng(idx)
-                End If
-                j = CInt(StrSplit(xx(1), ")", dd))
-                sss(n, 2) = dd(0)
-                ' Y is negated so that yy(1) holds the deepest downward extent. Points above zero
-                ' never raise it, since it starts at 0.
-                jdd = -CDbl(dd(0))
-                If yy(1) < jdd Then
-                    yy(1) = CSng(jdd)
-                End If
-                sss(n, 3) = CObj("")
-                If xx(2) = "\makebox" Then
-                    sss(n, 0) = "2"
-                    If xx(5) = "\rule" Then
-                        sss(n, 0) = "12"
+        Try
+            Do While Not EOF(1)
+                ss = LineInput(1)
+                If Mid(ss, 2, 3) = "put" Then
+                    ' Cuts off the leading "\put(" and the final character. For example,
+                    ' "\put(10,-20){\circle{3}}" splits into "10", "-20)", "\circle", "3" and "". A
+                    ' text label containing a comma, brace or parenthesis is cut short.
+                    j = CInt(StrSplitS(Mid(ss, 6, Len(ss) - 6), ",", "{", "(", "}", xx))
+                    sss(n, 1) = CObj(xx(0))
+                    idx = CDbl(xx(0))
+                    If yy(0) < idx Then
+                        yy(0) = CSng(idx)
                     End If
-                ElseIf xx(2) = "\circle" Then
-                    sss(n, 0) = "3"
-                    sss(n, 3) = CObj(xx(3))
-                ElseIf xx(2) = "\circle*" Then
-                    sss(n, 0) = "13"
-                    sss(n, 3) = CObj(xx(3))
-                ElseIf xx(2) = "\line" Then
-                    sss(n, 0) = "4"
-                    j = CInt(StrSplit(xx(4), ")", dd))
-                    idd = CDbl(xx(3))
-                    jdd = CDbl(dd(0))
-                    If yy(0) < idd Then
-                        yy(0) = CSng(idd)
+                    j = CInt(StrSplit(xx(1), ")", dd))
+                    sss(n, 2) = dd(0)
+                    ' Y is negated so that yy(1) holds the deepest downward extent. Points above zero
+                    ' never raise it, since it starts at 0.
+                    jdd = -CDbl(dd(0))
+                    If yy(1) < jdd Then
+                        yy(1) = CSng(jdd)
                     End If
-                    j = CInt(StrSplit(xx(5), "}", dd))
-                    idx = CDbl(dd(0))
-                    ' A vertical line has a zero x slope, so its length is applied to y with the
-                    ' sign of the y slope.
-                    If -0.00001 < idd And idd < 0.00001 Then
-                        sss(n, 3) = "0"
-                        If jdd > 0 Then
-                            sss(n, 4) = Str(idx)
-                        Else
-                            sss(n, 4) = Str(-idx)
+                    sss(n, 3) = CObj("")
+                    If xx(2) = "\makebox" Then
+                        sss(n, 0) = "2"
+                        If xx(5) = "\rule" Then
+                            sss(n, 0) = "12"
                         End If
+                    ElseIf xx(2) = "\circle" Then
+                        sss(n, 0) = "3"
+                        sss(n, 3) = CObj(xx(3))
+                    ElseIf xx(2) = "\circle*" Then
+                        sss(n, 0) = "13"
+                        sss(n, 3) = CObj(xx(3))
+                    ElseIf xx(2) = "\line" Then
+                        sss(n, 0) = "4"
+                        j = CInt(StrSplit(xx(4), ")", dd))
+                        idd = CDbl(xx(3))
+                        jdd = CDbl(dd(0))
+                        If yy(0) < idd Then
+                            yy(0) = CSng(idd)
+                        End If
+                        j = CInt(StrSplit(xx(5), "}", dd))
+                        idx = CDbl(dd(0))
+                        ' A vertical line has a zero x slope, so its length is applied to y with the
+                        ' sign of the y slope.
+                        If -0.00001 < idd And idd < 0.00001 Then
+                            sss(n, 3) = "0"
+                            If jdd > 0 Then
+                                sss(n, 4) = Str(idx)
+                            Else
+                                sss(n, 4) = Str(-idx)
+                            End If
+                        Else
+                            ' Horizontal reach is the length, and vertical reach is scaled by the
+                            ' slope. For example, slope (2,1) with length 10 gives 10 and 5, and slope
+                            ' (-2,1) gives -10 and 5.
+                            If idd > 0 Then
+                                sss(n, 3) = Str(idx)
+                                sss(n, 4) = Str(jdd / idd * idx)
+                            Else
+                                sss(n, 3) = Str(-idx)
+                                sss(n, 4) = Str(-jdd / idd * idx)
+                            End If
+                        End If
+                    ElseIf xx(2) = "\LARGE$\triangle$" Then
+                        sss(n, 0) = "5"
+                    ElseIf xx(2) = "\Huge$\Diamond$" Then
+                        sss(n, 0) = "6"
                     Else
-                        ' Horizontal reach is the length, and vertical reach is scaled by the
-                        ' slope. For example, slope (2,1) with length 10 gives 10 and 5, and slope
-                        ' (-2,1) gives -10 and 5.
-                        If idd > 0 Then
-                            sss(n, 3) = Str(idx)
-                            sss(n, 4) = Str(jdd / idd * idx)
-                        Else
-                            sss(n, 3) = Str(-idx)
-                            sss(n, 4) = Str(-jdd / idd * idx)
-                        End If
+                        sss(n, 0) = "1"
+                        sss(n, 3) = CObj(xx(2))
                     End If
-                ElseIf xx(2) = "\LARGE$\triangle$" Then
-                    sss(n, 0) = "5"
-                ElseIf xx(2) = "\Huge$\Diamond$" Then
-                    sss(n, 0) = "6"
-                Else
-                    sss(n, 0) = "1"
-                    sss(n, 3) = CObj(xx(2))
+                    n += 1
                 End If
-                n += 1
-            End If
-        Loop
-        ' Terminator row, so sss needs at least one row more than the number of \put lines.
-        ' Otherwise an index error is raised.
-        sss(n, 0) = "0"
-        ReDim ix(0 To 0)
-        ix(0) = 1
-        ' Closes file number 1, which was opened above.
-        FileClose(ix)
+            Loop
+            ' Terminator row, so sss needs at least one row more than the number of \put lines.
+            ' Otherwise an index error is raised.
+            sss(n, 0) = "0"
+        Finally
+            ReDim ix(0 To 0)
+            ix(0) = 1
+            ' Closes file number 1, which was opened above, even when a line fails to parse.
+            FileClose(ix)
+        End Try
         Return yy
     End Function
 
