@@ -12,7 +12,6 @@ Public Class Rfamtree
         Dim ss As String
         Dim idx, idd, jdd As Double
         Dim n, ii, i, j As Integer
-        Dim ix() As Integer
         ' yy(2) is never set and stays 0.
         Dim yy(0 To 2) As Single
 
@@ -31,7 +30,7 @@ Public Class Rfamtree
                     ' "\put(10,-20){\circle{3}}" splits into "10", "-20)", "\circle", "3" and "". A
                     ' text label containing a comma, brace or parenthesis is cut short.
                     j = CInt(StrSplitS(Mid(ss, 6, Len(ss) - 6), ",", "{", "(", "}", xx))
-                    sss(n, 1) = CObj(xx(0))
+                    sss(n, 1) = xx(0)
                     idx = CDbl(xx(0))
                     If yy(0) < idx Then
                         yy(0) = CSng(idx)
@@ -44,7 +43,7 @@ Public Class Rfamtree
                     If yy(1) < jdd Then
                         yy(1) = CSng(jdd)
                     End If
-                    sss(n, 3) = CObj("")
+                    sss(n, 3) = ""
                     If xx(2) = "\makebox" Then
                         sss(n, 0) = "2"
                         If xx(5) = "\rule" Then
@@ -52,10 +51,10 @@ Public Class Rfamtree
                         End If
                     ElseIf xx(2) = "\circle" Then
                         sss(n, 0) = "3"
-                        sss(n, 3) = CObj(xx(3))
+                        sss(n, 3) = xx(3)
                     ElseIf xx(2) = "\circle*" Then
                         sss(n, 0) = "13"
-                        sss(n, 3) = CObj(xx(3))
+                        sss(n, 3) = xx(3)
                     ElseIf xx(2) = "\line" Then
                         sss(n, 0) = "4"
                         j = CInt(StrSplit(xx(4), ")", dd))
@@ -93,7 +92,7 @@ Public Class Rfamtree
                         sss(n, 0) = "6"
                     Else
                         sss(n, 0) = "1"
-                        sss(n, 3) = CObj(xx(2))
+                        sss(n, 3) = xx(2)
                     End If
                     n += 1
                 End If
@@ -102,10 +101,8 @@ Public Class Rfamtree
             ' Otherwise an index error is raised.
             sss(n, 0) = "0"
         Finally
-            ReDim ix(0 To 0)
-            ix(0) = 1
             ' Closes file number 1, which was opened above, even when a line fails to parse.
-            FileClose(ix)
+            FileClose(1)
         End Try
         Return yy
     End Function
