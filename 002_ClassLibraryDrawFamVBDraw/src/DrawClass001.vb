@@ -12,8 +12,8 @@ Public Class DrawClass001
 
     Public Function DrawFamtree(ByRef g As System.Drawing.Graphics, ByVal ip As Integer, ByVal sss(,) As String, ByVal smax() As Single) As Single()
 
-        Dim i, ii, p, f, fm As Integer
-        Dim s, awi11, ssx, ssy, s0, sx, swi, hi, ir As Single
+        Dim i, fm As Integer
+        Dim s, awi11, ssx, ssy, sx, swi, hi, ir As Single
 
         Dim pen_1 As New Pen(Color.Black)
         Dim brush_1 As New SolidBrush(Color.Black)
@@ -25,7 +25,6 @@ Public Class DrawClass001
         Dim sintcos() As Point = New Point(3) {New Point(2, 8), New Point(10, 16), New Point(18, 8), New Point(10, 0)}
 
         Dim clfam As VBIO.Rfamtree
-        Dim ret As String
 
         pen_1.Width = 1.0F
 

@@ -11,7 +11,7 @@ Public Class Rfamtree
         Dim xx(), dd() As String
         Dim ss As String
         Dim idx, idd, jdd As Double
-        Dim n, ii, i, j As Integer
+        Dim n, j As Integer
         ' yy(2) is never set and stays 0.
         Dim yy(0 To 2) As Single
 
@@ -112,7 +112,6 @@ Public Class Rfamtree
     ''' trailing delimiter yields a final empty piece.
     ''' </summary>
     Public Function StrSplit(ByRef str As String, ByRef strDelimiter As String, ByRef strArray() As String, Optional ByVal lCompare As Long = 0, Optional ByVal lDefaultMaxArray As Long = STRSPLIT_DAFAULT_MAXARRAY) As Long
-        Dim n As Long
         Dim i As Long
         Dim lStrLen As Long
         Dim lDelimiterLen As Long
@@ -165,7 +164,6 @@ Public Class Rfamtree
     End Function
 
     Private Function StrSplitS(ByRef str As String, ByRef sD1 As String, ByRef sD2 As String, ByRef sD3 As String, ByRef sD4 As String, ByRef strArray() As String, Optional ByVal lCompare As Long = 0, Optional ByVal lDefaultMaxArray As Long = STRSPLIT_DAFAULT_MAXARRAY) As Long
-        Dim n As Long
         Dim i As Long
         Dim lStrLen As Long
         Dim lDelimiterLen As Long
